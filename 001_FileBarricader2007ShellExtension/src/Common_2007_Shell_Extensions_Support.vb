@@ -166,6 +166,13 @@ Friend Enum PSPCALLBACKMESSAGES
   PSPCB_RELEASE = 1
   PSPCB_CREATE = 2
 End Enum
+
+''' <summary>
+''' The page callback of a PROPSHEETPAGE (PSP_USECALLBACK), called with PSPCB_CREATE and
+''' PSPCB_RELEASE.
+''' </summary>
+<System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+Friend Delegate Function PropertySheetCallback(ByVal hWnd As IntPtr, ByVal uMsg As PSPCALLBACKMESSAGES, ByVal ppsp As IntPtr) As Integer
 #End Region
 
 #Region " Supporting enumerations A"

@@ -129,3 +129,26 @@ Public Enum InfoFlags
   ''' </summary>
   DontExpandFolder = &H2
 End Enum
+
+''' <summary>
+''' The shell's icon handler interface, ANSI version. Without PreserveSig the return value is the
+''' native pwFlags out parameter.
+''' </summary>
+<ComImport()> _
+<InterfaceType(ComInterfaceType.InterfaceIsIUnknown)> _
+<Guid("000214EB-0000-0000-C000-000000000046")> _
+Public Interface IExtractIconA
+  Function GetIconLocation(ByVal uFlags As IconHandlerFlags, ByVal szIconFile As IntPtr, ByVal cchMax As Integer, ByRef piIndex As Integer) As IconHandlerReturnFlags
+  Sub Extract(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As IntPtr, ByRef phiconSmall As IntPtr, ByVal nIconSize As Integer)
+End Interface
+
+''' <summary>
+''' The shell's icon handler interface, Unicode version.
+''' </summary>
+<ComImport()> _
+<InterfaceType(ComInterfaceType.InterfaceIsIUnknown)> _
+<Guid("000214FA-0000-0000-C000-000000000046")> _
+Public Interface IExtractIconW
+  Function GetIconLocation(ByVal uFlags As IconHandlerFlags, ByVal szIconFile As IntPtr, ByVal cchMax As Integer, ByRef piIndex As Integer) As IconHandlerReturnFlags
+  Sub Extract(<MarshalAs(UnmanagedType.LPWStr)> ByVal pszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As IntPtr, ByRef phiconSmall As IntPtr, ByVal nIconSize As Integer)
+End Interface

@@ -41,6 +41,17 @@ Friend Interface IServiceProvider
 	Function QueryService(ByRef guidService As Guid, ByRef riid As Guid) As <MarshalAs(UnmanagedType.IUnknown)> Object
 End Interface
 
+''' <summary>
+''' The shell's info tip interface. Tip receives a string the COM task allocator owns.
+''' </summary>
+<ComImport()> _
+<InterfaceType(ComInterfaceType.InterfaceIsIUnknown)> _
+<Guid("00021500-0000-0000-C000-000000000046")> _
+Public Interface IQueryInfo
+	Sub GetInfoTip(ByVal Flags As QueryInfoFlags, ByRef Tip As IntPtr)
+	Function GetInfoFlags() As InfoFlags
+End Interface
+
 #End Region
 
 #Region " Supporting types "
@@ -80,6 +91,22 @@ Public Enum QueryInfoFlags
 	LinkNoTarget = &H2
 	LinkUseTarget = &H4
 	UseSlowTip = &H8
+End Enum
+
+''' <summary>
+''' The storage medium of an STGMEDIUM.
+''' </summary>
+<Flags()> _
+<System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+Friend Enum TYMED
+	TYMED_NULL = 0
+	TYMED_HGLOBAL = 1
+	TYMED_FILE = 2
+	TYMED_ISTREAM = 4
+	TYMED_ISTORAGE = 8
+	TYMED_GDI = 16
+	TYMED_MFPICT = 32
+	TYMED_ENHMF = 64
 End Enum
 
 <System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _

@@ -64,3 +64,26 @@ Public Structure ShellExecuteInfo
   Public hIcon As IntPtr    ' __ 'Nothing In .NET (semi-allocated, actually an object in managed code, so considered empty until ALLOCATED)
   Public hProcess As IntPtr   ' __ Yes you CAN have null, in some specific APIs - 'Nothing In .NET (semi-allocated, considered empty because it's a reference type - is more "empty")
 End Structure
+
+''' <summary>
+''' The native SHELLEXECUTEINFO (ANSI) that IShellExecuteHookA.Execute receives.
+''' </summary>
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)> _
+<System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+Friend Structure SHELLEXECUTEINFO_
+  Public cbSize As Integer
+  Public fMask As ShellExecuteHookFlags
+  Public hwnd As IntPtr
+  Public lpVerb As String
+  Public lpFile As String
+  Public lpParameters As String
+  Public lpDirectory As String
+  Public nShow As Integer
+  Public hInstApp As IntPtr
+  Public lpIDList As IntPtr
+  Public lpClass As String
+  Public hkeyClass As IntPtr
+  Public dwHotKey As Integer
+  Public hIcon As IntPtr
+  Public hProcess As IntPtr
+End Structure

@@ -70,7 +70,7 @@ Public Class BarricadedDrive
         reg.Dispose()
 
         If _operatingMode = OperatingMode.EncryptOnAdd Then
-            _fileSystemWatcherEncrypt = New FileSystemWatcher(drive, "*.*")
+            _fileSystemWatcherEncrypt = New FileSystemWatcher(drive & Path.DirectorySeparatorChar, "*.*")
             AddHandler _fileSystemWatcherEncrypt.Created, AddressOf _fileSystemWatcherEncrypt_Created
             With _fileSystemWatcherEncrypt
                 .IncludeSubdirectories = True

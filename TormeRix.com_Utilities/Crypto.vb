@@ -567,7 +567,10 @@ Public Class Crypto
         cargs.BytesTotalInternal = inFileLength
         RaiseEvent CryptoStarted(Me, cargs)
 
+#If SELF_DECRYPTOR Then
+        ' The self-decryptor reads the .fbx appended to its own EXE.
         inFileStream.Position = 196608
+#End If
         bytesTotal = inFileStream.Position
 
         readBytes = inFileStream.Read(passwordHeader, 0, passwordHeader.Length)
@@ -644,6 +647,31 @@ Public Class Crypto
         RaiseEvent CryptoCompleted(Me, cargs)
         cargs.Dispose()
     End Sub
+
+    ''' <summary>
+    ''' Encrypts a file for a mobile device (.fbm), with the password as plain text.
+    ''' </summary>
+    Public Sub EncryptFileMobile(ByVal inFile As String, ByVal outFile As String, ByVal password As String)
+        EncryptFile(inFile, outFile, ToSecureString(password))
+    End Sub
+
+    ''' <summary>
+    ''' Decrypts a file made by EncryptFileMobile (.fbm).
+    ''' </summary>
+    Public Sub DecryptFileMobile(ByVal inFile As String, ByVal outFile As String, ByVal password As String)
+        DecryptFile(inFile, outFile, ToSecureString(password))
+    End Sub
+
+    Private Function ToSecureString(ByVal value As String) As SecureString
+        Dim result As New SecureString
+
+        For Each c As Char In value
+            result.AppendChar(c)
+        Next
+
+        result.MakeReadOnly()
+        Return result
+    End Function
 
     ''' <summary>
     ''' Hash a file with the SHA-512 algorithm and return the
@@ -1203,7 +1231,7 @@ Public Class Crypto
 
                     My.Computer.FileSystem.RenameDirectory(path, hash)
 
-                    path = IO.Path.GetDirectoryName(path) & "\" & hash
+                    path = IO.Path.Combine(IO.Path.GetDirectoryName(path), hash)
                 Next
 
                 Directory.Delete(path)
@@ -1227,7 +1255,7 @@ Public Class Crypto
 
                 My.Computer.FileSystem.RenameFile(path, hash)
 
-                path = IO.Path.GetDirectoryName(path) & "\" & hash
+                path = IO.Path.Combine(IO.Path.GetDirectoryName(path), hash)
             Next
 
             File.Delete(path)
