@@ -62,6 +62,9 @@ Public Class BarricadedDrive
         _progressForm.Name &= drive
         _progressForm.lblHeading.Text = "Encrypting files on " & drive & "..."
         _progressForm.TopMost = True
+        ' Encryption runs through this window on the thread that made it (a window shown from
+        ' another thread never appears under Mono), so the window is made here.
+        Dim progressWindow As IntPtr = _progressForm.Handle
 
         Dim reg As New Registry(Application.ProductName)
         ' The target folder comes from the per-user registry value "Folder" under
@@ -187,8 +190,9 @@ Public Class BarricadedDrive
         Next
 
         If _encryptQueue.Count <> 0 Then
-            ' The initial batch runs on a thread-pool thread so that this call returns at once.
-            _encryptDelegateResult = _encryptDelegate.BeginInvoke(Nothing, Nothing)
+            ' The initial batch runs later on the UI thread, through the progress window, so that
+            ' this call returns at once.
+            _encryptDelegateResult = _progressForm.BeginInvoke(_encryptDelegate)
         End If
 
     End Sub
@@ -218,7 +222,7 @@ Public Class BarricadedDrive
         ' A worker is started only if none has run or the last one has finished. While one is
         ' running, its loop picks up this path because it keeps going until the queue is empty.
         If _encryptDelegateResult Is Nothing OrElse (_encryptDelegateResult.IsCompleted AndAlso _encryptQueue.Count <> 0) Then
-            _encryptDelegateResult = _encryptDelegate.BeginInvoke(Nothing, Nothing)
+            _encryptDelegateResult = _progressForm.BeginInvoke(_encryptDelegate)
         End If
 
     End Sub
