@@ -1295,7 +1295,7 @@ Public Class Crypto
             Throw New ArgumentException("The specified drive is not valid for this operation.", "drive")
         End If
 
-        Dim tempFile As String = dinfo.RootDirectory.FullName & "fbtemp.tmp"
+        Dim tempFile As String = IO.Path.Combine(dinfo.RootDirectory.FullName, "fbtemp.tmp")
         Dim tempStream As New FileStream(tempFile, _
                                          FileMode.Create, _
                                          FileAccess.Write, _
