@@ -8,7 +8,7 @@ cp -u "$packages"/xunit.runner.console/2.9.3/tools/net48/* bin/
 # The tests' HKEY_CURRENT_USER is a registry of their own.
 export HOME=$(mktemp -d) MONO_IOMAP=all
 set +e
-xvfb-run -a mono bin/xunit.console.exe bin/FileBarricader2007.Tests.dll -noshadow -parallel none | tee "$HOME/out.txt"
+xvfb-run -a mono bin/xunit.console.exe bin/FileBarricader2007.Tests.dll -noappdomain -parallel none | tee "$HOME/out.txt"
 status=${PIPESTATUS[0]}
 set -e
 summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$HOME/out.txt" | tail -1)

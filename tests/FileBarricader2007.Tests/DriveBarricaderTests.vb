@@ -11,7 +11,7 @@ Public Class DriveBarricaderTests
         original = WriteRandomFile(Path.Combine(folder, "sub", "report.doc"), 20000)
         Call New TormeRix.com_Utilities.Crypto().EncryptFile(Path.Combine(folder, "sub", "report.doc"), Path.Combine(folder, "sub", "report.doc.fbx"), Secure("pw"))
         File.Delete(Path.Combine(folder, "sub", "report.doc"))
-        Dim reg As New TormeRix.com_Utilities.Registry("FileBarricader™ 2007 DriveBarricader™")
+        Dim reg As New TormeRix.com_Utilities.Registry(Application.ProductName)
         reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & drive, "Folder", folder)
         reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & drive, "Password", New TormeRix.com_Utilities.Crypto().HashStringToBase64String("pw"))
         Environment.CurrentDirectory = NewFolder()
@@ -61,6 +61,32 @@ Public Class DriveBarricaderTests
         drive.Dispose()
 
         Assert.False(Directory.Exists("R:"))
+    End Sub
+
+    <Fact>
+    Public Sub AddingADriveSavesItsSettingsAndEncryptsWhatItsFolderHolds()
+        Dim folder As String = NewFolder()
+        WriteRandomFile(Path.Combine(folder, "a.txt"), 100)
+        Environment.CurrentDirectory = NewFolder()
+        Dim form As New frmAddDrive
+        CallPrivate(form, "frmAddDrive_Load", Nothing, EventArgs.Empty)
+        form.cmbDriveLetter.SelectedItem = "T:\"
+        form.cmbOperatingMode.SelectedIndex = 0
+        form.txtFolderToMapTo.Text = folder
+        form.txtPassword.Text = "pw"
+        form.txtConfirmPassword.Text = "pw"
+
+        CallPrivate(form, "btnOK_Click", Nothing, EventArgs.Empty)
+        WaitFor(Function() File.Exists(Path.Combine(folder, "a.txt.fbx")) AndAlso Not File.Exists(Path.Combine(folder, "a.txt")))
+        Main.drives(Main.drives.Count - 1).Dispose()
+        Main.drives.Clear()
+
+        Dim reg As New TormeRix.com_Utilities.Registry(Application.ProductName)
+        Assert.Equal(New TormeRix.com_Utilities.Crypto().HashStringToBase64String("pw"), reg.ReadUserRegValue(reg.AppRegKey & "\Drives\T:", "Password"))
+        Assert.Equal(folder, reg.ReadUserRegValue(reg.AppRegKey & "\Drives\T:", "Folder"))
+        Assert.Equal(1, reg.ReadUserRegValue(reg.AppRegKey & "\Drives\T:", "OperatingMode"))
+        Assert.Equal("DriveBarricader", reg.ReadSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\T\DefaultLabel", ""))
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\T")
     End Sub
 
     <Fact>

@@ -8,7 +8,7 @@ Public Class MainProgramTests
     ''' frmMain as the shell menu leaves it: the items under Items and the action, loaded.
     ''' </summary>
     Private Function LoadedForm(ByVal action As String, ByVal ParamArray items() As String) As frmMain
-        Dim reg As New TormeRix.com_Utilities.Registry("FileBarricader™ 2007")
+        Dim reg As New TormeRix.com_Utilities.Registry(Application.ProductName)
         reg.DeleteUserRegKey(reg.AppRegKey & "\Items")
         For Each item As String In items
             reg.WriteUserRegValue(reg.AppRegKey & "\Items", item, "")
