@@ -103,9 +103,11 @@ Public Class DriveBarricaderTests
                                               f.Close()
                                           End Sub)
         CallPrivate(form, "btnOK_Click", Nothing, EventArgs.Empty)
+        Dim result As DialogResult = form.DialogResult
+        form.Dispose()
 
         Assert.True(refused)
-        Assert.Equal(DialogResult.None, form.DialogResult)
+        Assert.Equal(DialogResult.None, result)
         Assert.False(Directory.Exists("S:"))
     End Sub
 
