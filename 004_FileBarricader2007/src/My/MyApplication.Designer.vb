@@ -1,6 +1,7 @@
 Namespace My
 
-    ' The application framework starts the program with frmMain.
+    ' The application framework starts the program with frmMain (the self-decryptor compiles
+    ' this file too).
     Partial Friend Class MyApplication
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
@@ -14,7 +15,7 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.FileBarricader_2007.frmMain
+            Me.MainForm = frmMain
         End Sub
 
     End Class
