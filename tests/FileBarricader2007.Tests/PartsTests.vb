@@ -181,6 +181,24 @@ End Class
 Public Class InstallerTests
 
     <Fact>
+    Public Sub InstallWritesTheSettingsAndShellKeysAndUninstallRemovesThem()
+        Dim reg As New TormeRix.com_Utilities.Registry("FileBarricader™ 2007")
+        Dim iconHandler As String = "HKEY_CLASSES_ROOT\FBMFile\shellex\IconHandler"
+
+        WhenShown(AddressOf IsMessageBox, Sub(f) f.DialogResult = DialogResult.No)
+        FileBarricader_2007_Custom_Actions.Main.Main(New String() {"install"})
+        Dim executable As Object = reg.ReadSystemRegValue(reg.AppRegKey & "\Settings", "Executable")
+        Dim handler As Object = Microsoft.Win32.Registry.GetValue(iconHandler, "", Nothing)
+        WhenShown(AddressOf IsMessageBox, Sub(f) f.Close())
+        FileBarricader_2007_Custom_Actions.Main.Main(New String() {"uninstall"})
+
+        Assert.EndsWith("FileBarricader 2007.exe", CStr(executable))
+        Assert.Equal("{FB24D576-F37E-4533-9FF6-6D622FD071AC}", handler)
+        Assert.Null(reg.ReadSystemRegValue(reg.AppRegKey & "\Settings", "Executable"))
+        Assert.Null(Microsoft.Win32.Registry.GetValue(iconHandler, "", Nothing))
+    End Sub
+
+    <Fact>
     Public Sub AMissingOrSecondArgumentIsRefused()
         Assert.Throws(Of ArgumentNullException)(Sub() FileBarricader_2007_Custom_Actions.Main.Main(Nothing))
         Assert.Throws(Of ArgumentException)(Sub() FileBarricader_2007_Custom_Actions.Main.Main(New String() {"install", "uninstall"}))
