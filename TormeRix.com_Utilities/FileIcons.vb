@@ -38,18 +38,24 @@ Public Class FileIcons
     ''' Files share an image by their extension.
     ''' </summary>
     Public Function GetAssociatedFileIconIndex(ByVal path As String, ByVal large As Boolean) As Integer
-        Return IconIndex("file" & IO.Path.GetExtension(path).ToLower, GetAssociatedFileIconAsIcon(path, large), large)
+        Return IconIndex("file" & IO.Path.GetExtension(path).ToLower, Function() GetAssociatedFileIconAsIcon(path, large), large)
     End Function
 
     Public Function GetAssociatedFolderIconIndex(ByVal path As String, ByVal large As Boolean) As Integer
-        Return IconIndex("folder", GetAssociatedFolderIconAsIcon(path, large), large)
+        Return IconIndex("folder", Function() GetAssociatedFolderIconAsIcon(path, large), large)
     End Function
 
-    Private Function IconIndex(ByVal key As String, ByVal icon As Icon, ByVal large As Boolean) As Integer
+    ''' <summary>
+    ''' The icon is drawn only for a key the list does not hold yet.
+    ''' </summary>
+    Private Function IconIndex(ByVal key As String, ByVal getIcon As Func(Of Icon), ByVal large As Boolean) As Integer
         Dim list As ImageList = Images(large)
 
-        If Not list.Images.ContainsKey(key) Then list.Images.Add(key, icon)
-        icon.Dispose()
+        If Not list.Images.ContainsKey(key) Then
+            Using icon As Icon = getIcon()
+                list.Images.Add(key, icon)
+            End Using
+        End If
 
         Return list.Images.IndexOfKey(key)
     End Function
