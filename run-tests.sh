@@ -11,8 +11,8 @@ set +e
 xvfb-run -a mono bin/xunit.console.exe bin/FileBarricader2007.Tests.dll -noappdomain -parallel none | tee "$HOME/out.txt"
 status=${PIPESTATUS[0]}
 set -e
-summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$HOME/out.txt" | tail -1)
-total=$(echo "$summary" | sed -E 's/Total: ([0-9]*).*/\1/')
-failed=$(echo "$summary" | sed -E 's/.*Errors: ([0-9]*), Failed: ([0-9]*)/\1+\2/' | bc)
-echo "tests: $((total - failed)) passed, $failed failed"
+# Total, errors and failed from the runner's summary line.
+set -- $(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$HOME/out.txt" | tail -1 | grep -o '[0-9]*')
+failed=$((${2:-0} + ${3:-0}))
+echo "tests: $((${1:-0} - failed)) passed, $failed failed"
 exit "$status"
