@@ -109,6 +109,9 @@ Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim updateFunction As UpdateDelegate
 
+        ' Mono raises Load again each time ShowInTaskbar re-creates the window; only the first one loads.
+        If _action IsNot Nothing Then Exit Sub
+
         'Add the after select event handler.
         AddHandler Me.tvwFiles.AfterSelect, AddressOf Me.tvwFiles_AfterSelect
 

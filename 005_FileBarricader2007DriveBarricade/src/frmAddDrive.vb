@@ -113,7 +113,7 @@ Public Class frmAddDrive
     End Sub
 
     Private Sub lblURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblURL.Click
-        System.Diagnostics.Process.Start("http://www.vendor.example")
+        Process.Start("http://www.vendor.example")
     End Sub
 
     Private Sub tsbAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbAbout.Click
@@ -123,7 +123,7 @@ Public Class frmAddDrive
     End Sub
 
     Private Sub lblDonation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDonation.Click
-        System.Diagnostics.Process.Start("http://www.vendor.example/Donate.aspx")
+        Process.Start("http://www.vendor.example/Donate.aspx")
     End Sub
 
     Private Sub btnFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolder.Click

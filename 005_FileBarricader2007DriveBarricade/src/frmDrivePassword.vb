@@ -82,7 +82,7 @@ Public Class frmDrivePassword
 
 #Region "lbURL_Click"
     Private Sub lblURL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblURL.Click
-        Diagnostics.Process.Start("http://www.vendor.example")
+        Process.Start("http://www.vendor.example")
     End Sub
 #End Region
 
@@ -96,7 +96,7 @@ Public Class frmDrivePassword
 
 #Region "Donate"
     Private Sub lblDonation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDonation.Click
-        Diagnostics.Process.Start("http://www.vendor.example/Donate.aspx")
+        Process.Start("http://www.vendor.example/Donate.aspx")
     End Sub
 #End Region
 

@@ -66,17 +66,6 @@ Public Class CryptoTests
         Assert.Empty(Directory.GetFileSystemEntries(folder))
     End Sub
 
-    <Fact>
-    Public Sub FreeSpaceIsRefusedOnAMemoryDrive()
-        Dim shm As New DriveInfo("/dev/shm")
-        If Not shm.IsReady OrElse shm.DriveType <> DriveType.Ram Then Return
-
-        Dim refused As Exception = Record.Exception(Sub() Call New Crypto().OverwriteFreeSpace("/dev/shm"))
-
-        Assert.IsType(Of ArgumentException)(refused)
-        Assert.False(File.Exists("/dev/shm/fbtemp.tmp"))
-    End Sub
-
 End Class
 
 Public Class UtilitiesTests

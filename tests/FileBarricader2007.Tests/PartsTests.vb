@@ -51,6 +51,22 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
+    Public Sub ShowingAndRunningInBackgroundKeepTheLoadedRunAndItsChoices()
+        Dim folder As String = NewFolder()
+        WriteRandomFile(Path.Combine(folder, "a.txt"), 100)
+        Dim form As frmMain = LoadedForm("encrypt", Path.Combine(folder, "a.txt"))
+        form.rbnRestart.Checked = True
+
+        ' Mono raises Load on Show and again when ShowInTaskbar re-creates the window.
+        form.Show()
+        form.ShowInTaskbar = False
+
+        Assert.Equal("encrypt", GetPrivate(form, "_action"))
+        Assert.True(form.rbnRestart.Checked)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub AnExistingTargetIsAnErrorUnlessOverwritingAndCancelTouchesNothing()
         Dim folder As String = NewFolder()
         WriteRandomFile(Path.Combine(folder, "a.txt"), 100)
