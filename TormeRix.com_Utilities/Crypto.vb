@@ -38,10 +38,13 @@ Public Class Crypto
 
         Dim byteSS As IntPtr
         Dim byteArray() As Byte
+        Dim chars(value.Length - 1) As Char
 
         byteSS = Marshal.SecureStringToBSTR(value)
-        byteArray = System.Text.Encoding.ASCII.GetBytes(Marshal.PtrToStringBSTR(byteSS))
+        Marshal.Copy(byteSS, chars, 0, chars.Length)
         Marshal.ZeroFreeBSTR(byteSS)
+        byteArray = System.Text.Encoding.UTF8.GetBytes(chars)
+        Array.Clear(chars, 0, chars.Length)
 
         byteArray = provider.ComputeHash(byteArray)
         provider.Clear()
@@ -78,10 +81,13 @@ Public Class Crypto
 
         Dim byteSS As IntPtr
         Dim byteArray() As Byte
+        Dim chars(value.Length - 1) As Char
 
         byteSS = Marshal.SecureStringToBSTR(value)
-        byteArray = System.Text.Encoding.ASCII.GetBytes(Marshal.PtrToStringBSTR(byteSS))
+        Marshal.Copy(byteSS, chars, 0, chars.Length)
         Marshal.ZeroFreeBSTR(byteSS)
+        byteArray = System.Text.Encoding.UTF8.GetBytes(chars)
+        Array.Clear(chars, 0, chars.Length)
 
         byteArray = provider.ComputeHash(byteArray)
         provider.Clear()
@@ -116,7 +122,7 @@ Public Class Crypto
 
         If provider Is Nothing Then provider = New SHA512Managed()
 
-        Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(value)
+        Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(value)
         bytes = provider.ComputeHash(bytes)
         provider.Clear()
 
@@ -150,7 +156,7 @@ Public Class Crypto
 
         If provider Is Nothing Then provider = New SHA512Managed()
 
-        Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(value)
+        Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(value)
         bytes = provider.ComputeHash(bytes)
         provider.Clear()
 
@@ -224,13 +230,15 @@ Public Class Crypto
             passwordHeader &= "03"
         ElseIf TypeOf provider Is System.Security.Cryptography.RijndaelManaged Then
             passwordHeader &= "04"
+        Else
+            Throw New ArgumentException("The provider specified is not supported.", "provider")
         End If
 
         memStream = New MemoryStream()
         memStream.SetLength(0)
         outStream = New CryptoStream(memStream, provider.CreateEncryptor(), CryptoStreamMode.Write)
 
-        outStream.Write(System.Text.Encoding.ASCII.GetBytes(value), 0, System.Text.Encoding.ASCII.GetBytes(value).Length)
+        outStream.Write(System.Text.Encoding.UTF8.GetBytes(value), 0, System.Text.Encoding.UTF8.GetBytes(value).Length)
         outStream.FlushFinalBlock()
 
         returnValue = passwordHeader & Convert.ToBase64String(memStream.ToArray())
@@ -303,7 +311,7 @@ Public Class Crypto
         inStream.Write(Convert.FromBase64String(value.Substring(256)), 0, Convert.FromBase64String(value.Substring(256)).Length)
         inStream.FlushFinalBlock()
 
-        returnValue = System.Text.Encoding.ASCII.GetString(memStream.ToArray())
+        returnValue = System.Text.Encoding.UTF8.GetString(memStream.ToArray())
 
         memStream.Close()
         inStream.Clear()
@@ -436,6 +444,11 @@ Public Class Crypto
             passwordHeader &= "03"
         ElseIf TypeOf provider Is System.Security.Cryptography.RijndaelManaged Then
             passwordHeader &= "04"
+        Else
+            inFileStream.Close()
+            outFileStream.Close()
+            File.Delete(outFile)
+            Throw New ArgumentException("The provider specified is not supported.", "provider")
         End If
 
         inFileLength = inFileStream.Length
@@ -446,20 +459,27 @@ Public Class Crypto
 
         outStream = New CryptoStream(outFileStream, provider.CreateEncryptor(), CryptoStreamMode.Write)
 
-        While bytesTotal < inFileLength
-            readBytes = inFileStream.Read(buffer, 0, buffer.Length)
-            bytesTotal += readBytes
-            cargs.BytesThisCycleInternal = readBytes
-            cargs.BytesDoneInternal = bytesTotal
+        Try
+            While bytesTotal < inFileLength
+                readBytes = inFileStream.Read(buffer, 0, buffer.Length)
+                bytesTotal += readBytes
+                cargs.BytesThisCycleInternal = readBytes
+                cargs.BytesDoneInternal = bytesTotal
 
-            outStream.Write(buffer, 0, readBytes)
-            cargs.EndTimeInternal = Now()
-            RaiseEvent CryptoProgress(Me, cargs)
+                outStream.Write(buffer, 0, readBytes)
+                cargs.EndTimeInternal = Now()
+                RaiseEvent CryptoProgress(Me, cargs)
 
-            If cargs.Cancel Then Exit While
-        End While
+                If cargs.Cancel Then Exit While
+            End While
 
-        outStream.FlushFinalBlock()
+            outStream.FlushFinalBlock()
+        Catch
+            inFileStream.Close()
+            outFileStream.Close()
+            File.Delete(outFile)
+            Throw
+        End Try
         outStream.Close()
         outStream.Clear()
         outFileStream.Close()
@@ -619,20 +639,27 @@ Public Class Crypto
 
         outStream = New CryptoStream(outFileStream, provider.CreateDecryptor(), CryptoStreamMode.Write)
 
-        While bytesTotal < inFileLength
-            readBytes = inFileStream.Read(buffer, 0, buffer.Length)
-            bytesTotal += readBytes
-            cargs.BytesThisCycleInternal = readBytes
-            cargs.BytesDoneInternal = bytesTotal
+        Try
+            While bytesTotal < inFileLength
+                readBytes = inFileStream.Read(buffer, 0, buffer.Length)
+                bytesTotal += readBytes
+                cargs.BytesThisCycleInternal = readBytes
+                cargs.BytesDoneInternal = bytesTotal
 
-            outStream.Write(buffer, 0, readBytes)
-            cargs.EndTimeInternal = Now()
-            RaiseEvent CryptoProgress(Me, cargs)
+                outStream.Write(buffer, 0, readBytes)
+                cargs.EndTimeInternal = Now()
+                RaiseEvent CryptoProgress(Me, cargs)
 
-            If cargs.Cancel Then Exit While
-        End While
+                If cargs.Cancel Then Exit While
+            End While
 
-        outStream.FlushFinalBlock()
+            outStream.FlushFinalBlock()
+        Catch
+            inFileStream.Close()
+            outFileStream.Close()
+            File.Delete(outFile)
+            Throw
+        End Try
         outStream.Close()
         outStream.Clear()
         outFileStream.Close()
@@ -1177,7 +1204,7 @@ Public Class Crypto
         cargs.BytesTotalInternal = fileLength
         RaiseEvent CryptoStarted(Me, cargs)
 
-        While bytesDone < fileLength
+        While bytesDone < fileLength OrElse readBytes > 0
             readBytes = compressStream.Read(buffer, 0, buffer.Length)
             cargs.BytesThisCycleInternal = inFileStream.Position - bytesDone
             bytesDone = inFileStream.Position
@@ -1307,178 +1334,188 @@ Public Class Crypto
             Throw New IOException("The temporary file could not be opened for overwriting.")
         End If
 
-        Dim totalBytes As Long
-        Dim number As System.Security.Cryptography.RandomNumberGenerator
-        Dim buffer() As Byte
-        number = System.Security.Cryptography.RandomNumberGenerator.Create()
-        ReDim buffer(bufferSize * 1024 - 1)
+        Try
+            Dim totalBytes As Long
+            Dim number As System.Security.Cryptography.RandomNumberGenerator
+            Dim buffer() As Byte
+            number = System.Security.Cryptography.RandomNumberGenerator.Create()
+            ReDim buffer(bufferSize * 1024 - 1)
 
-        number.GetBytes(buffer)
+            number.GetBytes(buffer)
 
-        Dim cargs As New CryptoEventArgs()
-        cargs.StartTimeInternal = Now()
-        cargs.StatusDescriptionInternal = "Overwriting " & tempFile & " with random bytes"
+            Dim cargs As New CryptoEventArgs()
+            cargs.StartTimeInternal = Now()
+            cargs.StatusDescriptionInternal = "Overwriting " & tempFile & " with random bytes"
 
-        totalBytes = dinfo.AvailableFreeSpace
+            totalBytes = dinfo.AvailableFreeSpace
 
-        cargs.BytesTotalInternal = totalBytes
+            cargs.BytesTotalInternal = totalBytes
 
-        RaiseEvent CryptoStarted(Me, cargs)
+            RaiseEvent CryptoStarted(Me, cargs)
 
-        While dinfo.AvailableFreeSpace > 0
-            If buffer.Length > dinfo.AvailableFreeSpace Then
-                ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
+            While dinfo.AvailableFreeSpace > 0
+                If buffer.Length > dinfo.AvailableFreeSpace Then
+                    ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
 
-                number.GetBytes(buffer)
+                    number.GetBytes(buffer)
 
-                tempStream.Write(buffer, 0, buffer.Length)
+                    tempStream.Write(buffer, 0, buffer.Length)
 
-                cargs.BytesThisCycleInternal = buffer.Length
-                cargs.BytesDoneInternal = totalBytes
-                cargs.EndTimeInternal = Now()
+                    cargs.BytesThisCycleInternal = buffer.Length
+                    cargs.BytesDoneInternal = totalBytes
+                    cargs.EndTimeInternal = Now()
 
-                RaiseEvent CryptoProgress(Me, cargs)
+                    RaiseEvent CryptoProgress(Me, cargs)
 
-                Exit While
-            Else
-                tempStream.Write(buffer, 0, buffer.Length)
+                    Exit While
+                Else
+                    tempStream.Write(buffer, 0, buffer.Length)
 
-                cargs.BytesThisCycleInternal = buffer.Length
-                cargs.BytesDoneInternal = totalBytes - dinfo.AvailableFreeSpace
-                cargs.EndTimeInternal = Now()
+                    cargs.BytesThisCycleInternal = buffer.Length
+                    cargs.BytesDoneInternal = totalBytes - dinfo.AvailableFreeSpace
+                    cargs.EndTimeInternal = Now()
 
-                RaiseEvent CryptoProgress(Me, cargs)
+                    RaiseEvent CryptoProgress(Me, cargs)
+                End If
+
+                If cargs.Cancel Then Exit While
+            End While
+
+            tempStream.Close()
+
+            Try
+                File.Delete(tempFile)
+            Catch
+            End Try
+
+            If Not cargs.Cancel Then
+                tempStream = New FileStream(tempFile, _
+                                            FileMode.Create, _
+                                            FileAccess.Write, _
+                                            FileShare.None, _
+                                            bufferSize * 1024 - 1, _
+                                            FileOptions.WriteThrough)
+
+                ReDim buffer(bufferSize * 1024 - 1)
+
+                For index As Integer = 0 To buffer.Length - 1
+                    buffer(index) = 255
+                Next
+
+                cargs = New CryptoEventArgs()
+                cargs.StartTimeInternal = Now()
+                cargs.StatusDescriptionInternal = "Overwriting " & tempFile & " with byte 255"
+
+                totalBytes = dinfo.AvailableFreeSpace
+
+                cargs.BytesTotalInternal = totalBytes
+
+                RaiseEvent CryptoStarted(Me, cargs)
+
+                While dinfo.AvailableFreeSpace > 0
+                    If buffer.Length > dinfo.AvailableFreeSpace Then
+                        ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
+
+                        For index As Integer = 0 To buffer.Length - 1
+                            buffer(index) = 255
+                        Next
+
+                        tempStream.Write(buffer, 0, buffer.Length)
+
+                        cargs.BytesThisCycleInternal = buffer.Length
+                        cargs.BytesDoneInternal = totalBytes
+                        cargs.EndTimeInternal = Now()
+
+                        RaiseEvent CryptoProgress(Me, cargs)
+
+                        Exit While
+                    Else
+                        tempStream.Write(buffer, 0, buffer.Length)
+
+                        cargs.BytesThisCycleInternal = buffer.Length
+                        cargs.BytesDoneInternal = totalBytes - dinfo.AvailableFreeSpace
+                        cargs.EndTimeInternal = Now()
+
+                        RaiseEvent CryptoProgress(Me, cargs)
+                    End If
+
+                    If cargs.Cancel Then Exit While
+                End While
+
+                tempStream.Close()
             End If
 
-            If cargs.Cancel Then Exit While
-        End While
+            Try
+                File.Delete(tempFile)
+            Catch
+            End Try
 
-        tempStream.Close()
+            If Not cargs.Cancel Then
+                tempStream = New FileStream(tempFile, _
+                                            FileMode.Create, _
+                                            FileAccess.Write, _
+                                            FileShare.None, _
+                                            bufferSize * 1024 - 1, _
+                                            FileOptions.WriteThrough)
 
-        Try
-            File.Delete(tempFile)
+                ReDim buffer(bufferSize * 1024 - 1)
+
+                cargs = New CryptoEventArgs()
+                cargs.StartTimeInternal = Now()
+                cargs.StatusDescriptionInternal = "Overwriting " & tempFile & " with byte 0"
+
+                totalBytes = dinfo.AvailableFreeSpace
+
+                cargs.BytesTotalInternal = totalBytes
+
+                RaiseEvent CryptoStarted(Me, cargs)
+
+                While dinfo.AvailableFreeSpace > 0
+                    If buffer.Length > dinfo.AvailableFreeSpace Then
+                        ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
+
+                        tempStream.Write(buffer, 0, buffer.Length)
+
+                        cargs.BytesThisCycleInternal = buffer.Length
+                        cargs.BytesDoneInternal = totalBytes
+                        cargs.EndTimeInternal = Now()
+
+                        RaiseEvent CryptoProgress(Me, cargs)
+
+                        Exit While
+                    Else
+                        tempStream.Write(buffer, 0, buffer.Length)
+
+                        cargs.BytesThisCycleInternal = buffer.Length
+                        cargs.BytesDoneInternal = totalBytes - dinfo.AvailableFreeSpace
+                        cargs.EndTimeInternal = Now()
+
+                        RaiseEvent CryptoProgress(Me, cargs)
+                    End If
+
+                    If cargs.Cancel Then Exit While
+                End While
+
+                tempStream.Close()
+            End If
+
+            Try
+                File.Delete(tempFile)
+            Catch
+            End Try
+
+            cargs.EndTimeInternal = Now()
+            RaiseEvent CryptoCompleted(Me, cargs)
+            cargs.Dispose()
         Catch
-        End Try
-
-        If Not cargs.Cancel Then
-            tempStream = New FileStream(tempFile, _
-                                        FileMode.Create, _
-                                        FileAccess.Write, _
-                                        FileShare.None, _
-                                        bufferSize * 1024 - 1, _
-                                        FileOptions.WriteThrough)
-
-            ReDim buffer(bufferSize * 1024 - 1)
-
-            For index As Integer = 0 To buffer.Length - 1
-                buffer(index) = 255
-            Next
-
-            cargs = New CryptoEventArgs()
-            cargs.StartTimeInternal = Now()
-            cargs.StatusDescriptionInternal = "Overwriting " & tempFile & " with byte 255"
-
-            totalBytes = dinfo.AvailableFreeSpace
-
-            cargs.BytesTotalInternal = totalBytes
-
-            RaiseEvent CryptoStarted(Me, cargs)
-
-            While dinfo.AvailableFreeSpace > 0
-                If buffer.Length > dinfo.AvailableFreeSpace Then
-                    ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
-
-                    For index As Integer = 0 To buffer.Length - 1
-                        buffer(index) = 255
-                    Next
-
-                    tempStream.Write(buffer, 0, buffer.Length)
-
-                    cargs.BytesThisCycleInternal = buffer.Length
-                    cargs.BytesDoneInternal = totalBytes
-                    cargs.EndTimeInternal = Now()
-
-                    RaiseEvent CryptoProgress(Me, cargs)
-
-                    Exit While
-                Else
-                    tempStream.Write(buffer, 0, buffer.Length)
-
-                    cargs.BytesThisCycleInternal = buffer.Length
-                    cargs.BytesDoneInternal = totalBytes - dinfo.AvailableFreeSpace
-                    cargs.EndTimeInternal = Now()
-
-                    RaiseEvent CryptoProgress(Me, cargs)
-                End If
-
-                If cargs.Cancel Then Exit While
-            End While
-
-            tempStream.Close()
-        End If
-
-        Try
+            ' A failed write, such as on a full drive, must not leave the drive filled.
+            Try
+                tempStream.Close()
+            Catch
+            End Try
             File.Delete(tempFile)
-        Catch
+            Throw
         End Try
-
-        If Not cargs.Cancel Then
-            tempStream = New FileStream(tempFile, _
-                                        FileMode.Create, _
-                                        FileAccess.Write, _
-                                        FileShare.None, _
-                                        bufferSize * 1024 - 1, _
-                                        FileOptions.WriteThrough)
-
-            ReDim buffer(bufferSize * 1024 - 1)
-
-            cargs = New CryptoEventArgs()
-            cargs.StartTimeInternal = Now()
-            cargs.StatusDescriptionInternal = "Overwriting " & tempFile & " with byte 0"
-
-            totalBytes = dinfo.AvailableFreeSpace
-
-            cargs.BytesTotalInternal = totalBytes
-
-            RaiseEvent CryptoStarted(Me, cargs)
-
-            While dinfo.AvailableFreeSpace > 0
-                If buffer.Length > dinfo.AvailableFreeSpace Then
-                    ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
-
-                    tempStream.Write(buffer, 0, buffer.Length)
-
-                    cargs.BytesThisCycleInternal = buffer.Length
-                    cargs.BytesDoneInternal = totalBytes
-                    cargs.EndTimeInternal = Now()
-
-                    RaiseEvent CryptoProgress(Me, cargs)
-
-                    Exit While
-                Else
-                    tempStream.Write(buffer, 0, buffer.Length)
-
-                    cargs.BytesThisCycleInternal = buffer.Length
-                    cargs.BytesDoneInternal = totalBytes - dinfo.AvailableFreeSpace
-                    cargs.EndTimeInternal = Now()
-
-                    RaiseEvent CryptoProgress(Me, cargs)
-                End If
-
-                If cargs.Cancel Then Exit While
-            End While
-
-            tempStream.Close()
-        End If
-
-        Try
-            File.Delete(tempFile)
-        Catch
-        End Try
-
-        cargs.EndTimeInternal = Now()
-        RaiseEvent CryptoCompleted(Me, cargs)
-        cargs.Dispose()
     End Sub
 #End Region
 

@@ -42,9 +42,9 @@ Public Class IconHandlerFB2007FBXFile
 
         Dim g As Graphics = Graphics.FromImage(lrgBm)
         g.DrawIcon(lckIcon, 0, 0)
-        ' The badge goes in the bottom-right corner. A 32-pixel icon with a 16-pixel badge puts it
+        ' The badge goes in the bottom-right corner. A 32-pixel bitmap with a 16-pixel badge puts it
         ' at (16, 16).
-        g.DrawIcon(pgmSmallIcon, lckIcon.Width - pgmSmallIcon.Width, lckIcon.Height - pgmSmallIcon.Height)
+        g.DrawIcon(pgmSmallIcon, largeSize - pgmSmallIcon.Width, largeSize - pgmSmallIcon.Height)
         ' The HICON is separate from the bitmap and is handed to the caller. The bitmap can
         ' therefore be disposed afterwards.
         largeIcon = lrgBm.GetHicon
@@ -52,7 +52,8 @@ Public Class IconHandlerFB2007FBXFile
 
         Dim g1 As Graphics = Graphics.FromImage(smlBm)
         g1.DrawIcon(unlckIcon, 0, 0)
-        g1.DrawIcon(pgmSmallIcon, unlckIcon.Width - pgmSmallIcon.Width, unlckIcon.Height - pgmSmallIcon.Height)
+        ' The small icon gets the badge at half its size, so the file's icon still shows.
+        g1.DrawIcon(pgmSmallIcon, New Rectangle(smallSize \ 2, smallSize \ 2, smallSize \ 2, smallSize \ 2))
         smallIcon = smlBm.GetHicon
         g1.Dispose()
 

@@ -39,10 +39,10 @@ Public Class frmCreateSelfDecryptor
 
         ' The output keeps the source path with its extension replaced by .exe, in the same
         ' folder.
-        If IO.File.Exists(fInfo.FullName.Replace(fInfo.Extension, "") & ".exe") = True Then
+        If IO.File.Exists(IO.Path.ChangeExtension(fInfo.FullName, ".exe")) = True Then
             Select Case MessageBox.Show(Me, "The file '" & fInfo.FullName.Replace(fInfo.Extension, "") & ".exe' already exists." & vbNewLine & vbNewLine & "Do you want to overwrite it?", "Overwrite", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case Windows.Forms.DialogResult.Yes
-                    IO.File.Delete(fInfo.FullName.Replace(fInfo.Extension, "") & ".exe")
+                    IO.File.Delete(IO.Path.ChangeExtension(fInfo.FullName, ".exe"))
                 Case Else
                     Me.Close()
                     Exit Sub
@@ -51,11 +51,11 @@ Public Class frmCreateSelfDecryptor
 
         ' The stub must be in place before the target is opened in Append mode, so the encrypted
         ' bytes land after it.
-        IO.File.Copy(selfDecryptor, fInfo.FullName.Replace(fInfo.Extension, "") & ".exe")
+        IO.File.Copy(selfDecryptor, IO.Path.ChangeExtension(fInfo.FullName, ".exe"))
 
         'Now we have a copy of the decryptor exe file. Let's append the data to it.
-        Dim fscs As New IO.FileStream(_file, IO.FileMode.Open)
-        Dim fscd As New IO.FileStream(fInfo.FullName.Replace(fInfo.Extension, "") & ".exe", IO.FileMode.Append)
+        Dim fscs As New IO.FileStream(_file, IO.FileMode.Open, IO.FileAccess.Read)
+        Dim fscd As New IO.FileStream(IO.Path.ChangeExtension(fInfo.FullName, ".exe"), IO.FileMode.Append)
 
         Dim totalRead As Long
 

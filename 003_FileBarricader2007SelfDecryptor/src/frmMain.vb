@@ -137,6 +137,7 @@ Public Class frmMain
         DisableChildren(tbpOptions)
 
         btnCancel.Text = "Cancel"
+        Dim failed As Boolean = False
 
         Try
 
@@ -205,6 +206,7 @@ Public Class frmMain
             End While
 
         Catch ex As Exception
+            failed = True
             MessageBox.Show(Me, ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
@@ -222,7 +224,9 @@ Public Class frmMain
         btnCancel.Text = "Close"
         btnCancel.Focus()
 
-        MessageBox.Show(Me, "The process has completed!", "Done", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        If Not failed Then
+            MessageBox.Show(Me, "The process has completed!", "Done", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
 
     End Sub
 #End Region

@@ -100,6 +100,13 @@ Public Class frmMain
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim oRegistry As TormeRix.com_Utilities.Registry
 
+        ' While processing runs the window stays open; closing it asks to cancel, as Cancel does.
+        If btnCancel.Text = "Cancel" Then
+            e.Cancel = True
+            btnCancel_Click(btnCancel, EventArgs.Empty)
+            Exit Sub
+        End If
+
         oRegistry = New TormeRix.com_Utilities.Registry(Application.ProductName)
         oRegistry.DeleteUserRegKey(oRegistry.AppRegKey & "\Items")
         oRegistry.Dispose()
@@ -438,7 +445,14 @@ Public Class frmMain
 
         oIcons = New TormeRix.com_Utilities.FileIcons
 
-        oItems = IO.Directory.GetDirectories(path)
+        Try
+            oItems = IO.Directory.GetDirectories(path)
+        Catch ex As UnauthorizedAccessException
+            ' A folder that may not be listed stays in the tree, empty, with its error.
+            AddError(New IO.DirectoryInfo(path), ex.Message)
+            oIcons.Dispose()
+            Exit Sub
+        End Try
         Array.Sort(Of String)(oItems)
 
         For Each sItem As String In oItems
@@ -938,8 +952,9 @@ Public Class frmMain
                             oPassword.lblText.Text = "The password specified is invalid for '" & CType(treeNode.Tag, IO.FileInfo).FullName & "'." & vbNewLine & "Please supply the correct password."
                             If oPassword.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 ' The new password replaces txtPassword, so every remaining file
-                                ' is also decrypted with it.
+                                ' is also decrypted with it. OK stays off for the rest of the run.
                                 Me.txtPassword.Text = oPassword.txtPassword.Text
+                                Me.btnOK.Enabled = False
                                 oPassword.Dispose()
                             Else
                                 oPassword.Dispose()

@@ -55,7 +55,8 @@ Public Class BarricadedDrive
         _password = password
         _driveNumber = driveNumber
 
-        _encryptQueue = New Queue
+        ' Watcher threads add to this queue while the progress window's thread takes from it.
+        _encryptQueue = Queue.Synchronized(New Queue)
         _decryptQueue = New Queue
         _progressForm = New frmProgress(driveNumber)
 
@@ -154,9 +155,12 @@ Public Class BarricadedDrive
 
             Else
 
-                ' The watcher exists only in EncryptOnAdd mode. The other mode has nothing to stop
-                ' here.
+                ' The watcher exists only in EncryptOnAdd mode. Files it queued that no worker has
+                ' encrypted yet are encrypted here, while their paths still resolve.
                 _fileSystemWatcherEncrypt.Dispose()
+                If _encryptQueue.Count <> 0 Then
+                    Encrypt()
+                End If
 
             End If
 
@@ -373,10 +377,15 @@ Public Class BarricadedDrive
 
                     fileLocked = True
 
-                Catch ex As Exception
+                Catch ex As IOException
+                    ' A file in use is waited for; any other failure, such as a file made with
+                    ' another password, is reported and the file is left encrypted.
                     _progressForm.lblStatus.Text = "Waiting for " & _file & "..."
                     Application.DoEvents()
                     Thread.Sleep(500)
+                Catch ex As Exception
+                    fileLocked = True
+                    MessageBox.Show(_progressForm, "An error has occurred: " & ex.Message & vbNewLine & vbNewLine & "The file '" & _file & "' was not decrypted.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             End While
         End While
@@ -405,12 +414,13 @@ Public Class BarricadedDrive
         Dim result As New SecureString
 
         ' The password is copied character by character into a new SecureString, which is made
-        ' read-only before it is returned.
-        For Each ch As Char In Marshal.PtrToStringBSTR(passwordBstr)
-            result.AppendChar(ch)
+        ' read-only before it is returned; the unmanaged copy is then cleared and freed.
+        For index As Integer = 0 To value.Length - 1
+            result.AppendChar(ChrW(Marshal.ReadInt16(passwordBstr, index * 2)))
         Next
 
         result.MakeReadOnly()
+        Marshal.ZeroFreeBSTR(passwordBstr)
 
         Return result
 

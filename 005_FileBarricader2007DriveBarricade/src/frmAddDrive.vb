@@ -77,10 +77,10 @@ Public Class frmAddDrive
         reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & dl, "Folder", Me.txtFolderToMapTo.Text)
         reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & dl, "OperatingMode", Convert.ToInt32(CInt(DirectCast(Me.cmbOperatingMode.SelectedItem, ComboBoxItem).Value)))
 
-        ' A missing or zero Count is written as 0; any other Count is raised by one, so 2
+        ' A missing or zero Count is written as 1; any other Count is raised by one, so 2
         ' becomes 3.
         If reg.ReadUserRegValue(reg.AppRegKey & "\Drives", "Count") Is Nothing OrElse Convert.ToInt32(reg.ReadUserRegValue(reg.AppRegKey & "\Drives", "Count")) = 0 Then
-            reg.WriteUserRegValue(reg.AppRegKey & "\Drives", "Count", 0)
+            reg.WriteUserRegValue(reg.AppRegKey & "\Drives", "Count", 1)
         Else
             reg.WriteUserRegValue(reg.AppRegKey & "\Drives", "Count", Convert.ToInt32(reg.ReadUserRegValue(reg.AppRegKey & "\Drives", "Count")) + 1)
         End If

@@ -64,6 +64,41 @@ Public Class DriveBarricaderTests
     End Sub
 
     <Fact>
+    Public Sub DisposingAnEncryptOnAddDriveFirstEncryptsWhatIsStillQueued()
+        Dim original As Byte() = Nothing
+        Dim folder As String = EncryptedFolder("V:", original)
+        WriteRandomFile(Path.Combine(folder, "old.txt"), 3000)
+
+        ' No message is pumped, so the worker the drive started has not run yet.
+        Call New BarricadedDrive("V:", Secure("pw"), OperatingMode.EncryptOnAdd, 0).Dispose()
+
+        Assert.True(File.Exists(Path.Combine(folder, "old.txt.fbx")))
+        Assert.False(File.Exists(Path.Combine(folder, "old.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub AFileMadeWithAnotherPasswordIsReportedAndLeftEncrypted()
+        Dim original As Byte() = Nothing
+        Dim fbx As String = Path.Combine(EncryptedFolder("U:", original), "sub", "report.doc.fbx")
+        Dim reported As Boolean = False
+        ' Unreported, the file would be retried until it is gone.
+        Dim giveUp As New Timer With {.Interval = 10000}
+        AddHandler giveUp.Tick, Sub() File.Delete(fbx)
+        giveUp.Start()
+
+        WhenShown(AddressOf IsMessageBox, Sub(f)
+                                              reported = True
+                                              f.Close()
+                                          End Sub)
+        Dim drive As New BarricadedDrive("U:", Secure("other"), OperatingMode.DecryptOnStartEncryptOnClose, 0)
+        giveUp.Stop()
+        drive.Dispose()
+
+        Assert.True(reported)
+        Assert.True(File.Exists(fbx))
+    End Sub
+
+    <Fact>
     Public Sub AddingADriveSavesItsSettingsAndEncryptsWhatItsFolderHolds()
         Dim folder As String = NewFolder()
         WriteRandomFile(Path.Combine(folder, "a.txt"), 100)
@@ -85,6 +120,7 @@ Public Class DriveBarricaderTests
         Assert.Equal(New TormeRix.com_Utilities.Crypto().HashStringToBase64String("pw"), reg.ReadUserRegValue(reg.AppRegKey & "\Drives\T:", "Password"))
         Assert.Equal(folder, reg.ReadUserRegValue(reg.AppRegKey & "\Drives\T:", "Folder"))
         Assert.Equal(1, reg.ReadUserRegValue(reg.AppRegKey & "\Drives\T:", "OperatingMode"))
+        Assert.Equal(1, reg.ReadUserRegValue(reg.AppRegKey & "\Drives", "Count"))
         Assert.Equal("DriveBarricader", reg.ReadSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\T\DefaultLabel", ""))
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\T")
     End Sub

@@ -13,6 +13,21 @@ Public Class CryptoTests
 
         Assert.NotEqual(original, File.ReadAllBytes(Path.Combine(folder, "report.doc.fbx")).Skip(256).Take(100).ToArray())
         Assert.Equal(original, File.ReadAllBytes(Path.Combine(folder, "copy.doc")))
+        Assert.Equal("Grüße, €", crypto.DecryptStringFromBase64String(crypto.EncryptStringToBase64String("Grüße, €", Secure("pw")), Secure("pw")))
+        Assert.Throws(Of ArgumentException)(Sub() crypto.EncryptFile(Path.Combine(folder, "report.doc"), Path.Combine(folder, "aes.fbx"), Secure("pw"), Security.Cryptography.Aes.Create()))
+        Assert.False(File.Exists(Path.Combine(folder, "aes.fbx")))
+    End Sub
+
+    <Fact>
+    Public Sub CompressThenDecompressGivesTheOriginalBack()
+        Dim folder As String = NewFolder()
+        File.WriteAllBytes(Path.Combine(folder, "zeros.bin"), New Byte(3 * 1024 * 1024 - 1) {})
+        Dim crypto As New Crypto
+
+        crypto.CompressFile(Path.Combine(folder, "zeros.bin"), Path.Combine(folder, "zeros.gz"))
+        crypto.DecompressFile(Path.Combine(folder, "zeros.gz"), Path.Combine(folder, "copy.bin"))
+
+        Assert.Equal(3 * 1024 * 1024, New FileInfo(Path.Combine(folder, "copy.bin")).Length)
     End Sub
 
     <Fact>
@@ -28,6 +43,8 @@ Public Class CryptoTests
         Assert.Equal("The password specified is invalid.", wrong.Message)
         Assert.False(File.Exists(Path.Combine(folder, "out.txt")))
         Assert.Equal(original, File.ReadAllBytes(Path.Combine(folder, "right.txt")))
+        crypto.EncryptFileMobile(Path.Combine(folder, "a.txt"), Path.Combine(folder, "b.txt.fbm"), "naïve")
+        Assert.Throws(Of ArgumentException)(Sub() crypto.DecryptFileMobile(Path.Combine(folder, "b.txt.fbm"), Path.Combine(folder, "b.txt"), "naîve"))
     End Sub
 
     <Fact>

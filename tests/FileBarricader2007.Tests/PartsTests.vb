@@ -83,6 +83,14 @@ Public Class MainProgramTests
         SetPrivate(form, "_cancel", False)
         Run(form, "EncryptFiles")
         Assert.True(New FileInfo(Path.Combine(folder, "a.txt.fbm")).Length > 100)
+
+        ' Closing the window while a run goes on only asks to cancel it.
+        form.btnCancel.Text = "Cancel"
+        Dim closing As New FormClosingEventArgs(CloseReason.UserClosing, False)
+        WhenShown(AddressOf IsMessageBox, Sub(f) f.DialogResult = DialogResult.Yes)
+        CallPrivate(form, "frmMain_FormClosing", form, closing)
+        Assert.True(closing.Cancel)
+        Assert.True(CBool(GetPrivate(form, "_cancel")))
     End Sub
 
     <Fact>
@@ -107,6 +115,7 @@ Public Class MainProgramTests
         RunAll(form)
 
         Assert.True(asked)
+        Assert.False(form.btnOK.Enabled)
         Assert.Empty(form.lvwErrors.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
         Assert.Equal(doc, File.ReadAllBytes(Path.Combine(folder, "x", "report.doc")))
         Assert.Equal(txt, File.ReadAllBytes(Path.Combine(folder, "x", "notes.txt")))
@@ -190,6 +199,28 @@ Public Class ShellExtensionTests
 
         Assert.Equal(32, Icon.FromHandle(large).Width)
         Assert.Equal(16, Icon.FromHandle(small).ToBitmap().Height)
+    End Sub
+
+    <Fact>
+    Public Sub ASelfDecryptorIsMadeBesideTheFileEvenInAFolderNamedLikeIt()
+        Dim folder As String = Path.Combine(NewFolder(), "old.fbx")
+        WriteRandomFile(Path.Combine(folder, "report.doc.fbx"), 1000)
+        Dim reg As New TormeRix.com_Utilities.Registry("FileBarricader™ 2007")
+        Dim installed As Object = reg.ReadSystemRegValue(reg.AppRegKey & "\Settings", "Self Decryptor")
+        If installed Is Nothing Then reg.WriteSystemRegValue(reg.AppRegKey & "\Settings", "Self Decryptor", Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "FileBarricader 2007 Self Decryptor.exe"))
+
+        ' Keeps the original, then closes the completion message.
+        WhenShown(AddressOf IsMessageBox, Sub(f)
+                                              f.DialogResult = DialogResult.No
+                                              WhenShown(Function(g) IsMessageBox(g) AndAlso g IsNot f, Sub(g) g.Close())
+                                          End Sub)
+        Using form As New frmCreateSelfDecryptor(Path.Combine(folder, "report.doc.fbx"))
+            form.Show()
+        End Using
+        If installed Is Nothing Then reg.DeleteSystemRegValue(reg.AppRegKey & "\Settings", "Self Decryptor")
+
+        Assert.Equal(196608 + 1000, New FileInfo(Path.Combine(folder, "report.doc.exe")).Length)
+        Assert.True(File.Exists(Path.Combine(folder, "report.doc.fbx")))
     End Sub
 
 End Class
