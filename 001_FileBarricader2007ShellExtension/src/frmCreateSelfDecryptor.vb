@@ -40,7 +40,7 @@ Public Class frmCreateSelfDecryptor
         ' The output keeps the source path with its extension replaced by .exe, in the same
         ' folder.
         If IO.File.Exists(IO.Path.ChangeExtension(fInfo.FullName, ".exe")) = True Then
-            Select Case MessageBox.Show(Me, "The file '" & fInfo.FullName.Replace(fInfo.Extension, "") & ".exe' already exists." & vbNewLine & vbNewLine & "Do you want to overwrite it?", "Overwrite", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Select Case MessageBox.Show(Me, "The file '" & IO.Path.ChangeExtension(fInfo.FullName, ".exe") & "' already exists." & vbNewLine & vbNewLine & "Do you want to overwrite it?", "Overwrite", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case Windows.Forms.DialogResult.Yes
                     IO.File.Delete(IO.Path.ChangeExtension(fInfo.FullName, ".exe"))
                 Case Else

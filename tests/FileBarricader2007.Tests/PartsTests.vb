@@ -217,10 +217,24 @@ Public Class ShellExtensionTests
         Using form As New frmCreateSelfDecryptor(Path.Combine(folder, "report.doc.fbx"))
             form.Show()
         End Using
+        ' A file with no extension whose .exe is already there: overwrites it, keeps the original.
+        WriteRandomFile(Path.Combine(folder, "report"), 500)
+        WhenShown(AddressOf IsMessageBox, Sub(f)
+                                              f.DialogResult = DialogResult.Yes
+                                              WhenShown(Function(g) IsMessageBox(g) AndAlso g IsNot f, Sub(g)
+                                                                                                           g.DialogResult = DialogResult.No
+                                                                                                           WhenShown(Function(h) IsMessageBox(h) AndAlso h IsNot g, Sub(h) h.Close())
+                                                                                                       End Sub)
+                                          End Sub)
+        Using form As New frmCreateSelfDecryptor(Path.Combine(folder, "report"))
+            File.Copy(Path.Combine(folder, "report.doc.exe"), Path.Combine(folder, "report.exe"))
+            form.Show()
+        End Using
         If installed Is Nothing Then reg.DeleteSystemRegValue(reg.AppRegKey & "\Settings", "Self Decryptor")
 
         Assert.Equal(196608 + 1000, New FileInfo(Path.Combine(folder, "report.doc.exe")).Length)
         Assert.True(File.Exists(Path.Combine(folder, "report.doc.fbx")))
+        Assert.Equal(196608 + 500, New FileInfo(Path.Combine(folder, "report.exe")).Length)
     End Sub
 
 End Class
