@@ -987,12 +987,12 @@ Public Class frmMain
     Private Sub OverwriteFreeSpace(ByVal treeNode As TreeNode)
         Try
             If TypeOf treeNode.Tag Is IO.DriveInfo Then
-                Dim dirInfo As IO.DriveInfo = CType(treeNode.Tag, IO.DriveInfo)
+                Dim driveInfo As IO.DriveInfo = CType(treeNode.Tag, IO.DriveInfo)
 
-                GetInformation(dirInfo.RootDirectory)
+                GetInformation(driveInfo.RootDirectory)
 
                 _crypto = New TormeRix.com_Utilities.Crypto
-                _crypto.OverwriteFreeSpace(dirInfo.Name)
+                _crypto.OverwriteFreeSpace(driveInfo.Name)
                 _crypto.Dispose()
             End If
         Catch ex As Exception
@@ -1007,7 +1007,7 @@ Public Class frmMain
         ' Substring(0, 8) keeps "hh:mm:ss" from a TimeSpan string. For example, "00:03:25.1234567"
         ' gives "00:03:25". A zero span is exactly "00:00:00", so the string is never shorter than
         ' 8.
-        Me.lblProgress.Text = e.StatusDescription & ". " & e.PercentageDone.ToString("#,##0.00") & " % @ " & CDbl(e.BytesPerSecond / 1024).ToString("#,##0.00") & " KB/s (" & CDbl(e.BytesPerSecond / 1024 / 1024).ToString("#,##0.00") & " MB/s). Time left: " & e.TimeLeft.ToString.Substring(0, 8) & "."
+        Me.lblProgress.Text = e.StatusDescription & ". " & e.PercentageDone.ToString("#,##0.00") & " % @ " & (e.BytesPerSecond / 1024).ToString("#,##0.00") & " KB/s (" & (e.BytesPerSecond / 1024 / 1024).ToString("#,##0.00") & " MB/s). Time left: " & e.TimeLeft.ToString.Substring(0, 8) & "."
 
         If Not _action = "freespace" Then
             _totalBytesDone += e.BytesThisCycle
@@ -1016,10 +1016,10 @@ Public Class frmMain
                 ' Percent of the scaled total. For example, 25 MB done of 100 MB expected gives
                 ' 25.
                 Me.pgbTotalProgress.Value = (_totalBytesDone / _totalFileLength) * 100
-                Me.lblTotalProgress.Text = "Total progress: " & ((_totalBytesDone / _totalFileLength) * 100).ToString("#,##0.00") & " % @ " & CDbl(BytesPerSecond / 1024).ToString("#,##0.00") & " KB/s (" & CDbl(BytesPerSecond / 1024 / 1024).ToString("#,##0.00") & " MB/s). Time left: " & TimeLeft.ToString.Substring(0, 8) & "."
+                Me.lblTotalProgress.Text = "Total progress: " & ((_totalBytesDone / _totalFileLength) * 100).ToString("#,##0.00") & " % @ " & (BytesPerSecond / 1024).ToString("#,##0.00") & " KB/s (" & (BytesPerSecond / 1024 / 1024).ToString("#,##0.00") & " MB/s). Time left: " & TimeLeft.ToString.Substring(0, 8) & "."
             Else
                 Me.pgbTotalProgress.Value = 0
-                Me.lblTotalProgress.Text = "Total progress: " & CInt(0).ToString("#,##0.00") & " % @ " & CDbl(BytesPerSecond / 1024).ToString("#,##0.00") & " KB/s (" & CDbl(BytesPerSecond / 1024 / 1024).ToString("#,##0.00") & " MB/s). Time left: " & TimeLeft.ToString.Substring(0, 8) & "."
+                Me.lblTotalProgress.Text = "Total progress: " & CInt(0).ToString("#,##0.00") & " % @ " & (BytesPerSecond / 1024).ToString("#,##0.00") & " KB/s (" & (BytesPerSecond / 1024 / 1024).ToString("#,##0.00") & " MB/s). Time left: " & TimeLeft.ToString.Substring(0, 8) & "."
             End If
         End If
         ' Passing the flag through e.Cancel stops the current file part way, rather than only

@@ -240,13 +240,13 @@ Public Class BarricadedDrive
             _progressForm.lblHeading.Text = "Encrypting files on " & _drive & "..."
             _progressForm.Show()
             _progressForm.TopMost = True
-            Dim fileLocked As Boolean = False
+            Dim fileHandled As Boolean = False
 
             _file = _encryptQueue.Dequeue.ToString
 
             ' Each file is retried every 500 ms until it is processed. The loop also ends if the
             ' file is gone or the user refuses to overwrite.
-            While Not fileLocked
+            While Not fileHandled
                 Try
 
                     If Not System.IO.File.Exists(_file) Then Exit While
@@ -282,16 +282,16 @@ Public Class BarricadedDrive
                         _crypto.OverwriteFile(_file)
                         _crypto.Dispose()
                     Catch ex As Exception
-                        fileLocked = True
+                        fileHandled = True
                         Try
                             System.IO.File.Delete(_file)
                         Catch ex2 As Exception
-                            fileLocked = True
+                            fileHandled = True
                             MessageBox.Show(_progressForm, "An error has occurred: " & ex2.Message & vbNewLine & vbNewLine & "Encryption was successful but deletion failed. Please delete the file from your Barricaded Drive.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                     End Try
 
-                    fileLocked = True
+                    fileHandled = True
 
                 Catch ex As Exception
                     ' Any failure before this point, such as the file being in use, keeps the same
@@ -333,11 +333,11 @@ Public Class BarricadedDrive
             _progressForm.lblHeading.Text = "Decrypting files on " & _drive & "..."
             _progressForm.Show()
             _progressForm.TopMost = True
-            Dim fileLocked As Boolean = False
+            Dim fileHandled As Boolean = False
 
             _file = _decryptQueue.Dequeue.ToString
 
-            While Not fileLocked
+            While Not fileHandled
                 Try
 
                     If Not System.IO.File.Exists(_file) Then Exit While
@@ -366,16 +366,16 @@ Public Class BarricadedDrive
                         _crypto.OverwriteFile(_file)
                         _crypto.Dispose()
                     Catch ex As Exception
-                        fileLocked = True
+                        fileHandled = True
                         Try
                             System.IO.File.Delete(_file)
                         Catch ex2 As Exception
-                            fileLocked = True
+                            fileHandled = True
                             MessageBox.Show(_progressForm, "An error has occurred: " & ex2.Message & vbNewLine & vbNewLine & "Decryption was successful but deletion failed. Please delete the file from your Barricaded Drive.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                     End Try
 
-                    fileLocked = True
+                    fileHandled = True
 
                 Catch ex As IOException
                     ' A file in use is waited for; any other failure, such as a file made with
@@ -384,7 +384,7 @@ Public Class BarricadedDrive
                     Application.DoEvents()
                     Thread.Sleep(500)
                 Catch ex As Exception
-                    fileLocked = True
+                    fileHandled = True
                     MessageBox.Show(_progressForm, "An error has occurred: " & ex.Message & vbNewLine & vbNewLine & "The file '" & _file & "' was not decrypted.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             End While

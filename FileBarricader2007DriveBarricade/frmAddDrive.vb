@@ -6,19 +6,19 @@ Public Class frmAddDrive
     Private Sub frmAddDrive_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' GetLogicalDrives returns roots like "C:\", the same form as the combo items, so
         ' letters already in use are dropped from the list.
-        Dim drives_h() As String = Environment.GetLogicalDrives()
-        Dim cur As String
-        For Each cur In drives_h
-            Me.cmbDriveLetter.Items.Remove(cur)
+        Dim logicalDrives() As String = Environment.GetLogicalDrives()
+        Dim logicalDrive As String
+        For Each logicalDrive In logicalDrives
+            Me.cmbDriveLetter.Items.Remove(logicalDrive)
         Next
 
 
         ' The values 1 and 2 are later cast to OperatingMode, so they must match that enum.
-        Dim l As ArrayList = New ArrayList
-        l.Add(New ComboBoxItem("Encrypt files as they are added.", 1))
-        l.Add(New ComboBoxItem("Decrypt files on startup, encrypt files on close.", 2))
+        Dim operatingModes As ArrayList = New ArrayList
+        operatingModes.Add(New ComboBoxItem("Encrypt files as they are added.", 1))
+        operatingModes.Add(New ComboBoxItem("Decrypt files on startup, encrypt files on close.", 2))
 
-        cmbOperatingMode.DataSource = l
+        cmbOperatingMode.DataSource = operatingModes
         cmbOperatingMode.DisplayMember = "Text"
         cmbOperatingMode.ValueMember = "Value"
     End Sub
@@ -60,22 +60,22 @@ Public Class frmAddDrive
 
         Dim crypt As Crypto = New Crypto
 
-        Dim gwd, dl As String
-        gwd = Me.cmbDriveLetter.SelectedItem.ToString()
+        Dim driveRoot, drive As String
+        driveRoot = Me.cmbDriveLetter.SelectedItem.ToString()
         ' "E:\" becomes "E:", which names this drive's subkey under Drives.
-        dl = gwd.Replace("\", "")
+        drive = driveRoot.Replace("\", "")
 
         Dim reg As New Registry(Application.ProductName)
 
         ' Only a Base64 hash of the password goes to the registry.
-        Dim d As SecureString = New SecureString
+        Dim passwordToHash As SecureString = New SecureString
         For Each c As Char In Me.txtPassword.Text
-            d.AppendChar(c)
+            passwordToHash.AppendChar(c)
         Next
-        d.MakeReadOnly()
-        reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & dl, "Password", crypt.HashSecureStringToBase64String(d))
-        reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & dl, "Folder", Me.txtFolderToMapTo.Text)
-        reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & dl, "OperatingMode", Convert.ToInt32(CInt(DirectCast(Me.cmbOperatingMode.SelectedItem, ComboBoxItem).Value)))
+        passwordToHash.MakeReadOnly()
+        reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & drive, "Password", crypt.HashSecureStringToBase64String(passwordToHash))
+        reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & drive, "Folder", Me.txtFolderToMapTo.Text)
+        reg.WriteUserRegValue(reg.AppRegKey & "\Drives\" & drive, "OperatingMode", CInt(DirectCast(Me.cmbOperatingMode.SelectedItem, ComboBoxItem).Value))
 
         ' A missing or zero Count is written as 1; any other Count is raised by one, so 2
         ' becomes 3.
@@ -87,12 +87,12 @@ Public Class frmAddDrive
 
         ' The single letter, e.g. "E", selects Explorer's per-drive key, and the empty value
         ' name sets that key's default value.
-        reg.WriteSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\" & dl.Substring(0, 1) & "\DefaultIcon", "", Application.StartupPath & "\DriveBarricader.ico")
+        reg.WriteSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\" & drive.Substring(0, 1) & "\DefaultIcon", "", Application.StartupPath & "\DriveBarricader.ico")
         ' An empty drive name falls back to the label "DriveBarricader".
         If Me.txtDriveName.Text <> "" Then
-            reg.WriteSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\" & dl.Substring(0, 1) & "\DefaultLabel", "", Me.txtDriveName.Text)
+            reg.WriteSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\" & drive.Substring(0, 1) & "\DefaultLabel", "", Me.txtDriveName.Text)
         Else
-            reg.WriteSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\" & dl.Substring(0, 1) & "\DefaultLabel", "", "DriveBarricader")
+            reg.WriteSystemRegValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\DriveIcons\" & drive.Substring(0, 1) & "\DefaultLabel", "", "DriveBarricader")
         End If
 
         reg.Dispose()
@@ -106,7 +106,7 @@ Public Class frmAddDrive
         password.MakeReadOnly()
         ' drives.Count is read before Add, so with three drives listed the new one gets index
         ' 3.
-        Dim drive2Add As BarricadedDrive = New BarricadedDrive(dl, password, CType(CInt(DirectCast(Me.cmbOperatingMode.SelectedItem, ComboBoxItem).Value), OperatingMode), drives.Count)
+        Dim drive2Add As BarricadedDrive = New BarricadedDrive(drive, password, CType(CInt(DirectCast(Me.cmbOperatingMode.SelectedItem, ComboBoxItem).Value), OperatingMode), drives.Count)
         drives.Add(drive2Add)
 
         Me.Close()

@@ -11,7 +11,7 @@ Public Class frmShutdown
         ' Hidden first so this top-most dialog is off screen during the wait and the shutdown that
         ' follows.
         Me.Hide()
-        Dim obj As New Shutdown
+        Dim oShutdown As New Shutdown
         ' Select Case True runs the first branch whose radio button is checked; rbnProcessOnly
         ' starts checked.
         Select Case True
@@ -24,7 +24,7 @@ Public Class frmShutdown
                     End While
                     bd.Dispose()
                 Next
-                obj.ShutdownWindows(Shutdown.EWX.EWX_SHUTDOWN)
+                oShutdown.ShutdownWindows(Shutdown.EWX.EWX_SHUTDOWN)
             Case rbnFinishRestart.Checked = True
                 For Each bd As BarricadedDrive In drives
                     While bd.Encrypting OrElse bd.Decrypting
@@ -32,7 +32,7 @@ Public Class frmShutdown
                     End While
                     bd.Dispose()
                 Next
-                obj.ShutdownWindows(Shutdown.EWX.EWX_REBOOT)
+                oShutdown.ShutdownWindows(Shutdown.EWX.EWX_REBOOT)
             Case rbnFinishLogOff.Checked = True
                 For Each bd As BarricadedDrive In drives
                     While bd.Encrypting OrElse bd.Decrypting
@@ -40,14 +40,14 @@ Public Class frmShutdown
                     End While
                     bd.Dispose()
                 Next
-                obj.ShutdownWindows(Shutdown.EWX.EWX_LOGOFF)
+                oShutdown.ShutdownWindows(Shutdown.EWX.EWX_LOGOFF)
             Case rbnShutdown.Checked = True
                 ' Only the immediate options add EWX_FORCE; the finish options omit it.
-                obj.ShutdownWindows(Shutdown.EWX.EWX_SHUTDOWN Or Shutdown.EWX.EWX_FORCE)
+                oShutdown.ShutdownWindows(Shutdown.EWX.EWX_SHUTDOWN Or Shutdown.EWX.EWX_FORCE)
             Case rbnRestart.Checked = True
-                obj.ShutdownWindows(Shutdown.EWX.EWX_REBOOT Or Shutdown.EWX.EWX_FORCE)
+                oShutdown.ShutdownWindows(Shutdown.EWX.EWX_REBOOT Or Shutdown.EWX.EWX_FORCE)
             Case rbnLogOff.Checked = True
-                obj.ShutdownWindows(Shutdown.EWX.EWX_LOGOFF Or Shutdown.EWX.EWX_FORCE)
+                oShutdown.ShutdownWindows(Shutdown.EWX.EWX_LOGOFF Or Shutdown.EWX.EWX_FORCE)
             Case rbnCloseOnly.Checked = True
                 'do nothing... just close
             Case rbnProcessOnly.Checked = True
@@ -61,7 +61,7 @@ Public Class frmShutdown
                 MessageBox.Show(Me, "You have to select at least one of the options, or cancel this dialog.", "Options", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Show()
         End Select
-        obj.Dispose()
+        oShutdown.Dispose()
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

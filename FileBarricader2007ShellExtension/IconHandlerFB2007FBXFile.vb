@@ -31,8 +31,8 @@ Public Class IconHandlerFB2007FBXFile
         Dim ico As New TormeRix.com_Utilities.FileIcons
         ' Cuts the last four characters, so for "report.docx.fbx" the icon comes from
         ' "report.docx". This uses Filename from Load, not iconFile.
-        Dim lckIcon As Icon = ico.GetAssociatedFileIconAsIcon(Me.Filename.Substring(0, Me.Filename.Length - 4), True)
-        Dim unlckIcon As Icon = ico.GetAssociatedFileIconAsIcon(Me.Filename.Substring(0, Me.Filename.Length - 4), False)
+        Dim fileLargeIcon As Icon = ico.GetAssociatedFileIconAsIcon(Me.Filename.Substring(0, Me.Filename.Length - 4), True)
+        Dim fileSmallIcon As Icon = ico.GetAssociatedFileIconAsIcon(Me.Filename.Substring(0, Me.Filename.Length - 4), False)
         Dim pgmLargeIcon As Icon = ico.GetAssociatedFileIconAsIcon(pgm, True)
         Dim pgmSmallIcon As Icon = ico.GetAssociatedFileIconAsIcon(pgm, False)
         ico.Dispose()
@@ -41,7 +41,7 @@ Public Class IconHandlerFB2007FBXFile
         Dim smlBm As New Bitmap(smallSize, smallSize)
 
         Dim g As Graphics = Graphics.FromImage(lrgBm)
-        g.DrawIcon(lckIcon, 0, 0)
+        g.DrawIcon(fileLargeIcon, 0, 0)
         ' The badge goes in the bottom-right corner. A 32-pixel bitmap with a 16-pixel badge puts it
         ' at (16, 16).
         g.DrawIcon(pgmSmallIcon, largeSize - pgmSmallIcon.Width, largeSize - pgmSmallIcon.Height)
@@ -51,7 +51,7 @@ Public Class IconHandlerFB2007FBXFile
         g.Dispose()
 
         Dim g1 As Graphics = Graphics.FromImage(smlBm)
-        g1.DrawIcon(unlckIcon, 0, 0)
+        g1.DrawIcon(fileSmallIcon, 0, 0)
         ' The small icon gets the badge at half its size, so the file's icon still shows.
         g1.DrawIcon(pgmSmallIcon, New Rectangle(smallSize \ 2, smallSize \ 2, smallSize \ 2, smallSize \ 2))
         smallIcon = smlBm.GetHicon
@@ -60,8 +60,8 @@ Public Class IconHandlerFB2007FBXFile
         lrgBm.Dispose()
         smlBm.Dispose()
 
-        lckIcon.Dispose()
-        unlckIcon.Dispose()
+        fileLargeIcon.Dispose()
+        fileSmallIcon.Dispose()
         pgmLargeIcon.Dispose()
         pgmSmallIcon.Dispose()
     End Sub
