@@ -896,12 +896,12 @@ Public Class Crypto
 
         Dim fileLength As Long
         Dim bytesOverwritten As Long
-        Dim number As System.Security.Cryptography.RandomNumberGenerator
+        Dim randomGenerator As System.Security.Cryptography.RandomNumberGenerator
         Dim buffer() As Byte
-        number = System.Security.Cryptography.RandomNumberGenerator.Create()
+        randomGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
         ReDim buffer(bufferSize * 1024 - 1)
 
-        number.GetBytes(buffer)
+        randomGenerator.GetBytes(buffer)
 
         Dim cargs As New CryptoEventArgs()
         cargs.StartTimeInternal = Now()
@@ -917,7 +917,7 @@ Public Class Crypto
             If fileLength - bytesOverwritten < buffer.Length Then
                 ReDim buffer(Convert.ToInt32(fileLength - bytesOverwritten - 1))
 
-                number.GetBytes(buffer)
+                randomGenerator.GetBytes(buffer)
             End If
 
             overwriteStream.Write(buffer, 0, buffer.Length)
@@ -1236,15 +1236,14 @@ Public Class Crypto
     ''' <exception cref="Exception">The folder still contains files and/or sub-folders.</exception>
     Public Sub DeleteFromDisk(ByVal path As String)
         Dim hash As String
-        Dim count, count2 As Integer
+        Dim nameLength, pass As Integer
         Dim InvalidFileChar As Char
-        Dim InvalidPathChar As Char
 
         If Directory.Exists(path) Then
             If Directory.GetFiles(path).Length = 0 Then
-                count = IO.Path.GetFileName(path).Length
+                nameLength = IO.Path.GetFileName(path).Length
 
-                For count2 = 1 To 25
+                For pass = 1 To 25
                     hash = HashStringToBase64String(path)
 
                     For Each InvalidFileChar In IO.Path.GetInvalidFileNameChars()
@@ -1252,7 +1251,7 @@ Public Class Crypto
                     Next
 
                     Try
-                        hash = hash.Substring(0, count)
+                        hash = hash.Substring(0, nameLength)
                     Catch
                     End Try
 
@@ -1266,17 +1265,17 @@ Public Class Crypto
                 Throw New Exception("The folder still contains files and/or sub-folders.")
             End If
         ElseIf File.Exists(path) Then
-            count = IO.Path.GetFileName(path).Length
+            nameLength = IO.Path.GetFileName(path).Length
 
-            For count2 = 1 To 25
+            For pass = 1 To 25
                 hash = HashStringToBase64String(path)
 
-                For Each InvalidPathChar In System.IO.Path.GetInvalidFileNameChars()
-                    hash = hash.Replace(InvalidPathChar, "")
+                For Each InvalidFileChar In System.IO.Path.GetInvalidFileNameChars()
+                    hash = hash.Replace(InvalidFileChar, "")
                 Next
 
                 Try
-                    hash = hash.Substring(0, count)
+                    hash = hash.Substring(0, nameLength)
                 Catch
                 End Try
 
@@ -1336,12 +1335,12 @@ Public Class Crypto
 
         Try
             Dim totalBytes As Long
-            Dim number As System.Security.Cryptography.RandomNumberGenerator
+            Dim randomGenerator As System.Security.Cryptography.RandomNumberGenerator
             Dim buffer() As Byte
-            number = System.Security.Cryptography.RandomNumberGenerator.Create()
+            randomGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
             ReDim buffer(bufferSize * 1024 - 1)
 
-            number.GetBytes(buffer)
+            randomGenerator.GetBytes(buffer)
 
             Dim cargs As New CryptoEventArgs()
             cargs.StartTimeInternal = Now()
@@ -1357,7 +1356,7 @@ Public Class Crypto
                 If buffer.Length > dinfo.AvailableFreeSpace Then
                     ReDim buffer(Convert.ToInt32(dinfo.AvailableFreeSpace - 1))
 
-                    number.GetBytes(buffer)
+                    randomGenerator.GetBytes(buffer)
 
                     tempStream.Write(buffer, 0, buffer.Length)
 
